@@ -42,7 +42,7 @@ Public Class ChatOnline
 
     Private Sub CheckStatus() Handles pool.StatusChanged
         Select Case pool.getStatus
-            Case TicketPool.AccessState.OK
+            Case TicketPool.AccessState.Ready
             ' A kick or ban shows a notice, then closes this window.
             Case TicketPool.AccessState.Kicked : MsgBox("Du wurdest gekickt.", MsgBoxStyle.Exclamation) : Me.Close()
             Case TicketPool.AccessState.Banned : MsgBox("Du wurdest Verbannt.", MsgBoxStyle.Critical) : Me.Close()

@@ -7,7 +7,7 @@ Public Class Initial_Setup
     Private Sub Initial_Setup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         tbFilePath.Text = My.Settings.FilePath
-        If tbFilePath.Text <> "" Then tbFilePath.ForeColor = Color.Black
+        If tbFilePath.Text <> "Bsp.: C:\Program Files (x86)\Blizzard\World of Warcraft" Then tbFilePath.ForeColor = Color.Black
         cbLauncherMusic.Checked = My.Settings.AudioPlay
         My.Settings.Reload()
     End Sub
@@ -56,7 +56,7 @@ Public Class Initial_Setup
     End Sub
 
     Public Sub bUpdate_Click(sender As Object, e As EventArgs) Handles bUpdate.Click
-
+        main_page.UpdateCheck()
     End Sub
 
     Private Sub bBack_Launcher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bBack_Launcher.Click

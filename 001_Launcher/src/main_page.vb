@@ -8,7 +8,7 @@ Partial Public Class main_page
     ''' This download runs when the form is constructed, before main_page_load, so it happens before
     ''' the connection check in UpdateCheck.
     ''' </summary>
-    Dim version As String = web.DownloadString("http://cdn.gameserver.example/launcher/update/launcher_update/version.txt")
+    Dim version As String = web.DownloadString(My.Settings.UpdateUrl & "version.txt")
 
 
     Private Sub main_page_load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -45,7 +45,7 @@ Partial Public Class main_page
             Dim objPing As New System.Net.NetworkInformation.Ping
             ' A ping that times out returns a reply instead of throwing, so only an exception,
             ' such as a failed name lookup, gives False.
-            objPing.Send("google.de")
+            objPing.Send(My.Settings.PingHost)
             Return True
         Catch ex As Exception
             Return False
@@ -58,7 +58,7 @@ Partial Public Class main_page
         Me.bChat.Enabled() = False
         ' Connect blocks the Load until it connects or fails. pbYes and pbNo sit at the same
         ' location, and exactly one of them is shown.
-        Dim ipLocalEndPoint As New IPEndPoint(IPAddress.Parse("203.0.113.10"), 3724)
+        Dim ipLocalEndPoint As New IPEndPoint(IPAddress.Parse(My.Settings.ServerIP), 3724)
         Dim tcpClient As New TcpClient()
         Try
             'Try to Connect to the ipLocalEndPoint.
@@ -126,7 +126,8 @@ Partial Public Class main_page
             For Each files As String In My.Computer.FileSystem.GetFiles(
                 My.Settings.FilePath & "\Cache",
                 Microsoft.VisualBasic.FileIO.SearchOption.SearchAllSubDirectories, "*.*")
-                My.Computer.FileSystem.DeleteFile(files, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                ' My.Computer.FileSystem hands this on to FileIO.FileSystem, but Mono's hands it to DeleteDirectory.
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(files, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
             Next
             MsgBox("Cache wurde geleert.", vbInformation, "Erfolgreich")
         End If

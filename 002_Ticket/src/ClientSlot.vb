@@ -53,8 +53,8 @@ Class ClientSlot
                     streamw = New StreamWriter(stream)
                     streamr = New StreamReader(stream)
                     thrListen = New Thread(AddressOf listen)
-                    thrListen.Start()
                     myStatus = Status.Verbunden
+                    thrListen.Start()
                     bErgebnis = True
                 End If
             Catch ex As Exception
@@ -88,7 +88,9 @@ Class ClientSlot
 
         Do
             Try
-                sNachricht = Verschluesselung.entschluesseln(streamr.ReadLine(), sKey)
+                Dim sZeile As String = streamr.ReadLine()
+                If sZeile Is Nothing Then Exit Do
+                sNachricht = Verschluesselung.entschluesseln(sZeile, sKey)
                 sTyp = sNachricht.Substring(0, 3)
                 sInhalt = sNachricht.Substring(3)
                 Select Case sTyp

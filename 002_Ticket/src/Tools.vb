@@ -149,7 +149,7 @@ Class Tools
         If My.Computer.FileSystem.FileExists(sMACDatei) Then
             sMode = Split(leseDatei(sMACDatei), vbNewLine)(0)
         Else
-            Dim oSWri As New StreamWriter(sMACDatei)
+            Dim oSWri As New StreamWriter(sMACDatei) With {.NewLine = vbNewLine}
             oSWri.WriteLine("black")
             oSWri.WriteLine("Replace with MAC ...")
             oSWri.WriteLine("Replace with MAC ...")

@@ -1,0 +1,3 @@
+Public Class twitch
+
+End Class
