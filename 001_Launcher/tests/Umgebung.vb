@@ -8,6 +8,7 @@ Public Class Umgebung
     Implements IDisposable
 
     Public ReadOnly UpdateOrdner As String
+    Public ReadOnly TicketOrdner As String = Neu()
     Private ReadOnly httpServer As Process
     Private ReadOnly ticketServer As Process
 
@@ -25,7 +26,7 @@ Public Class Umgebung
         httpServer = Process.Start(New ProcessStartInfo("python3", "-m http.server 3724 --bind 127.0.0.1 --directory """ & sWurzel & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         ticketServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TicketServer.exe") & """") With {
-            .WorkingDirectory = Neu(), .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            .WorkingDirectory = TicketOrdner, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
         ticketServer.StandardOutput.ReadLine()
         Do
             Try
