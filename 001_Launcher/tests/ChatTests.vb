@@ -22,8 +22,8 @@ Public Class ChatTests
         name.bChat.PerformClick()
         Assert.True(name.IsDisposed)
         Dim chat As ChatOnline = Formulare.Forms.ChatOnline
-        Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 2)
-        Assert.Equal("@all", chat.cmbReceiver.Text)
+        ' IDUpdating runs on the pool's thread and chooses the receiver after filling the list.
+        Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 2 AndAlso chat.cmbReceiver.Text = "@all")
         Return chat
     End Function
 
@@ -42,10 +42,10 @@ Public Class ChatTests
                                    Dim chat As ChatOnline = ChatOeffnen(haupt)
                                    Dim sMeineID As String = CStr(chat.cmbReceiver.Items(0))
                                    Dim anderer As TicketPool = Anmelden()
-                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 3)
+                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 3 AndAlso chat.cmbReceiver.Text = "@all")
                                    chat.cmbReceiver.Text = anderer.getMyID()
                                    Dim dritter As TicketPool = Anmelden()
-                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 4)
+                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 4 AndAlso chat.cmbReceiver.Text <> "")
                                    Assert.Equal(anderer.getMyID(), chat.cmbReceiver.Text)
 
                                    chat.tbInput.Text = "Hallo"
@@ -72,7 +72,7 @@ Public Class ChatTests
 
                                    ' The chosen receiver leaves: @all is chosen again.
                                    anderer.dispose()
-                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 3)
+                                   Oberflaeche.Bis(Function() chat.cmbReceiver.Items.Count = 3 AndAlso chat.cmbReceiver.Text <> "")
                                    Assert.Equal("@all", chat.cmbReceiver.Text)
 
                                    haupt.Hide()
