@@ -14,7 +14,7 @@ done
 sed -i -e 's#http://cdn.gameserver.example/#http://127.0.0.1:3724/#' -e 's#>google.de<#>127.0.0.1<#' \
     -e 's#>203.0.113.10<#>127.0.0.1<#' 001_Launcher/src/bin/Debug/net48/Launcher.exe.config
 mkdir -p stubs/game/Cache
-trap 'trap - EXIT; kill 0' EXIT INT TERM
+trap 'trap - EXIT; kill 0' EXIT HUP INT TERM
 python3 -m http.server 3724 --bind 127.0.0.1 --directory stubs/update-server >/dev/null 2>&1 &
 sleep 1
 mono 001_Launcher/src/bin/Debug/net48/Launcher.exe &

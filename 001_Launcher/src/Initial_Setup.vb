@@ -45,6 +45,7 @@ Public Class Initial_Setup
 
         If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             tbFilePath.Text = FolderBrowserDialog1.SelectedPath
+            tbFilePath.ForeColor = Color.Black
         End If
     End Sub
 

@@ -95,6 +95,7 @@ Public Class HauptfensterTests
                                    s.FolderBrowserDialog1.SelectedPath = sOrdner
                                    s.open_file.PerformClick()
                                    Assert.Equal(sOrdner, s.tbFilePath.Text)
+                                   Assert.Equal(Color.Black, s.tbFilePath.ForeColor)
                                    s.cbLauncherMusic.Checked = False
                                    s.bSave.PerformClick()
                                    Launcher.My.MySettings.Default.Reload()
