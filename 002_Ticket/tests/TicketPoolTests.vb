@@ -77,42 +77,32 @@ Public Class TicketPoolTests
     End Sub
 
     <Fact>
-    Public Sub Datei_kommtGleichAn_FortschrittSteigt()
+    Public Sub Datei_kommtGleichAn_FortschrittSteigt_AbbruchLoeschtTeildatei()
         Using server As New ServerProzess(7104)
             Dim a As TicketPool = server.Anmelden()
             Dim b As TicketPool = server.Anmelden()
             Dim sQuelle As String = Zufallsdatei(20000)
-            Dim sZiel As String = sQuelle & ".ziel"
-            Dim sID As String = a.sendFile(sQuelle, sZiel, b.getMyID())
+            Dim sID As String = a.sendFile(sQuelle, sQuelle & ".ziel", b.getMyID())
             Dim werte As New List(Of Integer)
             ServerProzess.Bis(Function()
                                   werte.Add(a.getFileTransferProgressPercent(sID))
-                                  Return werte.Last() = 100 AndAlso GleicheDatei(sZiel, File.ReadAllBytes(sQuelle))
+                                  Return werte.Last() = 100 AndAlso GleicheDatei(sQuelle & ".ziel", File.ReadAllBytes(sQuelle))
                               End Function)
             Assert.Contains(werte, Function(w) w > 0 And w < 100)
             Assert.Equal(werte.OrderBy(Function(w) w), werte)
-            a.dispose() : b.dispose()
-        End Using
-    End Sub
 
-    <Fact>
-    Public Sub Datei_AbbruchLoeschtTeildatei()
-        Using server As New ServerProzess(7105)
-            Dim a As TicketPool = server.Anmelden()
-            Dim b As TicketPool = server.Anmelden()
-            Dim sQuelle As String = Zufallsdatei(500000)
-            Dim sZiel As String = sQuelle & ".ziel"
-            Dim sID As String = a.sendFile(sQuelle, sZiel, b.getMyID())
-            ServerProzess.Bis(Function() File.Exists(sZiel) And a.getFileTransferProgressPercent(sID) >= 10)
+            sQuelle = Zufallsdatei(500000)
+            sID = a.sendFile(sQuelle, sQuelle & ".ziel", b.getMyID())
+            ServerProzess.Bis(Function() File.Exists(sQuelle & ".ziel") And a.getFileTransferProgressPercent(sID) >= 10)
             a.abortFileTransfer(sID)
-            ServerProzess.Bis(Function() Not File.Exists(sZiel))
+            ServerProzess.Bis(Function() Not File.Exists(sQuelle & ".ziel"))
             a.dispose() : b.dispose()
         End Using
     End Sub
 
     <Fact>
     Public Sub KickUndBan()
-        Using server As New ServerProzess(7106)
+        Using server As New ServerProzess(7105)
             Dim a As TicketPool = server.Anmelden()
             Dim b As TicketPool = server.Anmelden()
             server.Befehl("kick " & a.getMyID())
@@ -128,7 +118,7 @@ Public Class TicketPoolTests
 
     <Fact>
     Public Sub Abmelden_entferntIDbeimAnderen()
-        Using server As New ServerProzess(7107)
+        Using server As New ServerProzess(7106)
             Dim a As TicketPool = server.Anmelden()
             Dim b As TicketPool = server.Anmelden()
             Dim sIdB As String = b.getMyID()
