@@ -89,15 +89,15 @@ Public Class ChatTests
                                    Dim haupt As main_page = Formulare.Forms.main_page
                                    haupt.Show()
                                    Dim chat As ChatOnline = ChatOeffnen(haupt)
-                                   umgebung.Befehl("kick " & CStr(chat.cmbReceiver.Items(0)))
+                                   umgebung.TicketServer.Befehl("kick " & CStr(chat.cmbReceiver.Items(0)))
                                    Assert.Equal("Du wurdest gekickt.", Oberflaeche.Meldung())
                                    Oberflaeche.Bis(Function() chat.IsDisposed)
                                    chat = ChatOeffnen(haupt)
-                                   umgebung.Befehl("ban " & CStr(chat.cmbReceiver.Items(0)))
+                                   umgebung.TicketServer.Befehl("ban " & CStr(chat.cmbReceiver.Items(0)))
                                    Assert.Equal("Du wurdest Verbannt.", Oberflaeche.Meldung())
                                    Oberflaeche.Bis(Function() chat.IsDisposed)
                                End Sub)
         ' The ban holds this machine's MAC: an empty list lets the other tests log in again.
-        File.Delete(Path.Combine(umgebung.TicketOrdner, ".mac.list"))
+        File.Delete(Path.Combine(umgebung.TicketServer.Ordner, ".mac.list"))
     End Sub
 End Class

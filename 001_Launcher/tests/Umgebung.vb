@@ -3,14 +3,14 @@ Imports System.Net.Sockets
 Imports Xunit
 
 ' The stand-ins the Launcher reaches: the update server and the game server's port (python3's
-' http.server on 127.0.0.1:3724, serving a folder of the tests) and the ticket server on port 7000.
+' http.server on 127.0.0.1:3724, serving a folder of the tests) and the ticket server on port 7000
+' (ServerProzess, shared with the library's tests).
 Public Class Umgebung
     Implements IDisposable
 
     Public ReadOnly UpdateOrdner As String
-    Public ReadOnly TicketOrdner As String = Neu()
+    Friend ReadOnly TicketServer As New ServerProzess(7000)
     Private ReadOnly httpServer As Process
-    Private ReadOnly ticketServer As Process
 
     Public Sub New()
         ' Mono's settings provider reads application settings from the entry assembly's .config,
@@ -25,9 +25,6 @@ Public Class Umgebung
         Version("1.0.0.0")
         httpServer = Process.Start(New ProcessStartInfo("python3", "-m http.server 3724 --bind 127.0.0.1 --directory """ & sWurzel & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        ticketServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TicketServer.exe") & """") With {
-            .WorkingDirectory = TicketOrdner, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        ticketServer.StandardOutput.ReadLine()
         Do
             Try
                 Using client As New TcpClient("127.0.0.1", 3724)
@@ -49,15 +46,9 @@ Public Class Umgebung
         File.WriteAllText(Path.Combine(UpdateOrdner, "version.txt"), sVersion)
     End Sub
 
-    ' A line typed at the ticket server's console.
-    Public Sub Befehl(ByVal sZeile As String)
-        ticketServer.StandardInput.WriteLine(sZeile)
-        ticketServer.StandardInput.Flush()
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
         httpServer.Kill()
-        ticketServer.Kill()
+        TicketServer.Dispose()
     End Sub
 End Class
 

@@ -7,15 +7,15 @@ Friend Class ServerProzess
     Implements IDisposable
 
     Public ReadOnly Port As Integer
+    Public ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly prozess As Process
 
     Public Sub New(ByVal iPort As Integer, Optional ByVal sPasswort As String = "")
         Port = iPort
-        Dim sOrdner As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(sOrdner)
+        Directory.CreateDirectory(Ordner)
         Dim sExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TicketServer.exe")
         prozess = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ """ & sPasswort & """ " & iPort) With {
-            .WorkingDirectory = sOrdner, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            .WorkingDirectory = Ordner, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
         prozess.StandardOutput.ReadLine()
     End Sub
 

@@ -144,11 +144,9 @@ Module TicketServer
     End Function
 
     Private Sub idListeSenden()
-        Dim sIDs As String
-        SyncLock verbindungen
-            sIDs = String.Join("=", verbindungen.Keys)
-        End SyncLock
-        For Each v As Verbindung In alleVerbindungen()
+        Dim alle As List(Of Verbindung) = alleVerbindungen()
+        Dim sIDs As String = String.Join("=", alle.ConvertAll(Function(c) c.ID))
+        For Each v As Verbindung In alle
             Try
                 v.senden("ukn" & "ids" & sIDs)
             Catch ex As Exception
