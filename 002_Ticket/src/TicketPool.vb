@@ -69,7 +69,9 @@ Public Class TicketPool
         Dim newFileSender As New FileSender(sSourceFile, sDestinationFile, sReceiverID)
         sReturn = newFileSender.getID()
 
-        fileSenders.Add(newFileSender)
+        SyncLock fileSenders
+            fileSenders.Add(newFileSender)
+        End SyncLock
 
 
         Return sReturn
@@ -78,11 +80,13 @@ Public Class TicketPool
     Public Function getFileTransferProgressPercent(ByVal sID As String) As Integer
         Dim iReturn As Integer = 0
 
-        For i As Integer = 0 To fileSenders.Count - 1
-            If fileSenders(i).getID() = sID Then
-                iReturn = fileSenders(i).getProzentFertig()
-            End If
-        Next
+        SyncLock fileSenders
+            For i As Integer = 0 To fileSenders.Count - 1
+                If fileSenders(i).getID() = sID Then
+                    iReturn = fileSenders(i).getProzentFertig()
+                End If
+            Next
+        End SyncLock
 
         Return iReturn
     End Function
@@ -119,23 +123,25 @@ Public Class TicketPool
     End Function
 
     Public Sub abortFileTransfer(ByVal sID As String)
-        For i As Integer = 0 To fileSenders.Count - 1
-            If fileSenders(i).getID() = sID Then
-                'Abbruch Ticket senden
+        SyncLock fileSenders
+            For i As Integer = 0 To fileSenders.Count - 1
+                If fileSenders(i).getID() = sID Then
+                    'Abbruch Ticket senden
 
-                Dim tiAbbruchTicket As New Ticket()
-                tiAbbruchTicket.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
-                tiAbbruchTicket.setSenderID(sMyID)
-                tiAbbruchTicket.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ABBRUCH")
-                tiAbbruchTicket.setApplicationID("Filetransfer")
+                    Dim tiAbbruchTicket As New Ticket()
+                    tiAbbruchTicket.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                    tiAbbruchTicket.setSenderID(sMyID)
+                    tiAbbruchTicket.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ABBRUCH")
+                    tiAbbruchTicket.setApplicationID("Filetransfer")
 
-                con.send("fle" & tiAbbruchTicket.ToString(), "ukn", False)
+                    con.send("fle" & tiAbbruchTicket.ToString(), "ukn", False)
 
-                fileSenders(i).close()
-                fileSenders.Remove(fileSenders(i))
-                Exit For
-            End If
-        Next
+                    fileSenders(i).close()
+                    fileSenders.Remove(fileSenders(i))
+                    Exit For
+                End If
+            Next
+        End SyncLock
 
     End Sub
 
@@ -154,35 +160,37 @@ Public Class TicketPool
     Private Sub fileAbsenden()
         If bTimerAbsendenFlag = False Then
             bTimerAbsendenFlag = True
-            For i As Integer = 0 To fileSenders.Count - 1
-                If fileSenders(i).bIgnorieren = False Then
-                    If fileSenders(i).getLastOneSent() = False Then
-                        Dim tiFleTransmission As New Ticket()
-                        tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
-                        tiFleTransmission.setSenderID(sMyID)
-                        If fileSenders(i).getInfoSchonVersendet() = True Then
-                            tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getData())
+            SyncLock fileSenders
+                For i As Integer = 0 To fileSenders.Count - 1
+                    If fileSenders(i).bIgnorieren = False Then
+                        If fileSenders(i).getLastOneSent() = False Then
+                            Dim tiFleTransmission As New Ticket()
+                            tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                            tiFleTransmission.setSenderID(sMyID)
+                            If fileSenders(i).getInfoSchonVersendet() = True Then
+                                tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getData())
+                            Else
+                                tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getInfo())
+                            End If
+
+                            tiFleTransmission.setApplicationID("Filetransfer")
+
+                            con.send("fle" & tiFleTransmission.ToString(), "ukn", False)
                         Else
-                            tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getInfo())
+                            Dim tiFleTransmission As New Ticket()
+                            tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                            tiFleTransmission.setSenderID(sMyID)
+                            tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ENDEERREICHT")
+                            tiFleTransmission.setApplicationID("Filetransfer")
+
+                            con.send("fle" & tiFleTransmission.ToString(), "ukn", False)
+
+                            fileSenders(i).close()
+                            fileSenders(i).bIgnorieren = True
                         End If
-
-                        tiFleTransmission.setApplicationID("Filetransfer")
-
-                        con.send("fle" & tiFleTransmission.ToString(), "ukn", False)
-                    Else
-                        Dim tiFleTransmission As New Ticket()
-                        tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
-                        tiFleTransmission.setSenderID(sMyID)
-                        tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ENDEERREICHT")
-                        tiFleTransmission.setApplicationID("Filetransfer")
-
-                        con.send("fle" & tiFleTransmission.ToString(), "ukn", False)
-
-                        fileSenders(i).close()
-                        fileSenders(i).bIgnorieren = True
                     End If
-                End If
-            Next
+                Next
+            End SyncLock
             bTimerAbsendenFlag = False
         End If
     End Sub
