@@ -30,12 +30,18 @@ Friend Class ServerProzess
     Public Function Anmelden(Optional ByVal sPasswort As String = "", Optional ByVal sApp As String = "Test",
                              Optional ByVal zustaende As List(Of TicketPool.AccessState) = Nothing) As TicketPool
         Dim liste As List(Of TicketPool.AccessState) = If(zustaende, New List(Of TicketPool.AccessState))
-        Dim pool As New TicketPool(Port, "localhost", sPasswort, sApp)
-        AddHandler pool.StatusChanged, Sub()
-                                           SyncLock liste
-                                               liste.Add(pool.getStatus())
-                                           End SyncLock
-                                       End Sub
+        Dim pool As TicketPool
+        ' The pool logs in from its constructor. A connection whose key exchange stays open holds the
+        ' server's next exchange back (one at a time), so no state passes before the handler is attached.
+        Using sperre As New Net.Sockets.TcpClient("localhost", Port)
+            Call New StreamReader(sperre.GetStream()).ReadLine()
+            pool = New TicketPool(Port, "localhost", sPasswort, sApp)
+            AddHandler pool.StatusChanged, Sub()
+                                               SyncLock liste
+                                                   liste.Add(pool.getStatus())
+                                               End SyncLock
+                                           End Sub
+        End Using
         Bis(Function() liste.Count > 0 AndAlso (liste(0) <> TicketPool.AccessState.Ready Or pool.getMyID() <> ""))
         Return pool
     End Function
