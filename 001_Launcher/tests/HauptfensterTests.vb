@@ -21,7 +21,7 @@ Public Class HauptfensterTests
 
     ' A game folder whose wow.exe notes that it was started.
     Private Shared Function Spielordner() As String
-        Dim sOrdner As String = Umgebung.Neu()
+        Dim sOrdner As String = ServerProzess.NeuerOrdner()
         File.WriteAllText(Path.Combine(sOrdner, "wow.exe"), "#!/bin/sh" & vbLf & "echo gestartet > """ & sOrdner & "/gestartet.txt""" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(sOrdner, "wow.exe") & """").WaitForExit()
         Return sOrdner

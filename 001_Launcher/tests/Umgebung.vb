@@ -19,7 +19,7 @@ Public Class Umgebung
         Launcher.My.MySettings.Default.Properties("PingHost").DefaultValue = "127.0.0.1"
         Launcher.My.MySettings.Default.Properties("ServerIP").DefaultValue = "127.0.0.1"
         Launcher.My.MySettings.Default.Reload()
-        Dim sWurzel As String = Neu()
+        Dim sWurzel As String = ServerProzess.NeuerOrdner()
         UpdateOrdner = Path.Combine(sWurzel, "launcher", "update", "launcher_update")
         Directory.CreateDirectory(UpdateOrdner)
         Version("1.0.0.0")
@@ -35,12 +35,6 @@ Public Class Umgebung
             End Try
         Loop
     End Sub
-
-    Public Shared Function Neu() As String
-        Dim sOrdner As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(sOrdner)
-        Return sOrdner
-    End Function
 
     Public Sub Version(ByVal sVersion As String)
         File.WriteAllText(Path.Combine(UpdateOrdner, "version.txt"), sVersion)

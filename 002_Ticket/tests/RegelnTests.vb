@@ -31,10 +31,7 @@ Public Class RegelnTests
     <InlineData(3000)>
     <InlineData(0)>
     Public Sub Datei_wirdZerlegtUndZusammengesetzt(ByVal iLaenge As Integer)
-        Dim daten(iLaenge - 1) As Byte
-        Call New Random(iLaenge).NextBytes(daten)
-        Dim sQuelle As String = Path.GetTempFileName()
-        File.WriteAllBytes(sQuelle, daten)
+        Dim sQuelle As String = TicketPoolTests.Zufallsdatei(iLaenge)
         Dim sZiel As String = sQuelle & ".ziel"
         Dim sender As New FileSender(sQuelle, sZiel, "2")
         Dim empfaenger As New FileReceiver(sender.getInfo())
@@ -43,6 +40,6 @@ Public Class RegelnTests
         Loop
         sender.close()
         empfaenger.close()
-        Assert.Equal(daten, File.ReadAllBytes(sZiel))
+        Assert.Equal(File.ReadAllBytes(sQuelle), File.ReadAllBytes(sZiel))
     End Sub
 End Class

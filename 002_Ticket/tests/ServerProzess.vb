@@ -7,12 +7,11 @@ Friend Class ServerProzess
     Implements IDisposable
 
     Public ReadOnly Port As Integer
-    Public ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Public ReadOnly Ordner As String = NeuerOrdner()
     Private ReadOnly prozess As Process
 
     Public Sub New(ByVal iPort As Integer, Optional ByVal sPasswort As String = "")
         Port = iPort
-        Directory.CreateDirectory(Ordner)
         Dim sExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TicketServer.exe")
         prozess = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ """ & sPasswort & """ " & iPort) With {
             .WorkingDirectory = Ordner, .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
@@ -50,6 +49,13 @@ Friend Class ServerProzess
         prozess.Kill()
         prozess.WaitForExit()
     End Sub
+
+    ' A new empty folder under the temp folder.
+    Public Shared Function NeuerOrdner() As String
+        Dim sOrdner As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(sOrdner)
+        Return sOrdner
+    End Function
 
     Public Shared Sub Bis(ByVal bedingung As Func(Of Boolean), Optional ByVal iSekunden As Integer = 30)
         Dim dtmEnde As Date = Now.AddSeconds(iSekunden)

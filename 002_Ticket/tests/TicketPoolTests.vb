@@ -18,7 +18,7 @@ Public Class TicketPoolTests
         End Try
     End Function
 
-    Private Shared Function Zufallsdatei(ByVal iLaenge As Integer) As String
+    Friend Shared Function Zufallsdatei(ByVal iLaenge As Integer) As String
         Dim daten(iLaenge - 1) As Byte
         Call New Random().NextBytes(daten)
         Dim sPfad As String = Path.GetTempFileName()
