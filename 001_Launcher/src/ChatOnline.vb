@@ -44,8 +44,8 @@ Public Class ChatOnline
         Select Case pool.getStatus
             Case TicketPool.AccessState.Ready
             ' A kick or ban shows a notice, then closes this window.
-            Case TicketPool.AccessState.Kicked : MsgBox("Du wurdest gekickt.", MsgBoxStyle.Exclamation) : Me.Close()
-            Case TicketPool.AccessState.Banned : MsgBox("Du wurdest Verbannt.", MsgBoxStyle.Critical) : Me.Close()
+            Case TicketPool.AccessState.Kicked : MsgBox("Du wurdest gekickt.", MsgBoxStyle.Exclamation) : pool.dispose() : Me.Close()
+            Case TicketPool.AccessState.Banned : MsgBox("Du wurdest Verbannt.", MsgBoxStyle.Critical) : pool.dispose() : Me.Close()
             Case Else : MsgBox("Status: " & pool.getStatus.ToString)
         End Select
     End Sub
@@ -119,7 +119,7 @@ Public Class ChatOnline
                         tbInput.Text = ""
                         Dim newTicket As New Ticket.Ticket
                         ' For example, "[05.03 | 02:15:07] Name: hello".
-                        newTicket.setData(Format(Now, "[dd.MM | hh:mm:ss] ") & sUsername & ": " & s)
+                        newTicket.setData(Format(Now, "[dd.MM | HH:mm:ss] ") & sUsername & ": " & s)
                         newTicket.setCommand("Message")
                         ' The combo text is the recipient ID, with "@all" meaning everyone.
                         newTicket.setReceiverID(cmbReceiver.Text)

@@ -16,7 +16,7 @@ Partial Public Class main_page
         ' Laden der Benutzereinstellungen
         My.Settings.Reload()
         ' Authentifizierung beim FTP Server-> Fehlerbehebung für den Update prozess
-        web.Credentials = New NetworkCredential("USERNAME", "PASSWORD")
+        web.Credentials = New NetworkCredential(My.Settings.UpdateUser, My.Settings.UpdatePassword)
         ' Prüfung auf eine verfügbare Internetverbindung & Version des Launchers
         UpdateCheck()
         Serverstatus()
@@ -27,7 +27,7 @@ Partial Public Class main_page
     Public Sub UpdateCheck()
         If TestInternetConnection Then
             Try
-                If version > lVersion.Text Then
+                If System.Version.Parse(version.Trim()) > System.Version.Parse(lVersion.Text) Then
                     Updater.ShowDialog()
                 Else
                     Me.Show()

@@ -57,6 +57,8 @@ Public Class HauptfensterTests
 
     <Fact>
     Public Sub UpdateCheck_NeueVersionGleicheVersionKeinNetz()
+        ' The same version with a line break after it brings no update.
+        umgebung.Version("1.0.0.0" & vbLf)
         Oberflaeche.Ausfuehren(Sub()
                                    Hauptfenster()
                                    Assert.Empty(Oberflaeche.Meldungen)

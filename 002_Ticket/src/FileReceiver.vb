@@ -18,7 +18,7 @@ Class FileReceiver
         iAnzahlParts = CInt(sInfoSplitted(2))
         iDateiLaenge = CInt(sInfoSplitted(3))
         iKBproPart = CInt(iDateiLaenge / 1024 / iAnzahlParts)
-        streamOutput = New IO.FileStream(sSchreibDatei, IO.FileMode.Append)
+        streamOutput = New IO.FileStream(sSchreibDatei, IO.FileMode.Create)
     End Sub
     Public Sub abbruch()
         close()

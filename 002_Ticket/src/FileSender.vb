@@ -17,7 +17,7 @@ Class FileSender
         sSpeicherDatei = sDestinationFile
         sEmpfaengerID = sReceiverID
         sID = (sSourceFile.GetHashCode() & My.User.Name.GetHashCode() & My.Computer.Clock.LocalTime.ToString().GetHashCode()).GetHashCode()
-        streamInput = New IO.FileStream(sSourceFile, IO.FileMode.Open)
+        streamInput = New IO.FileStream(sSourceFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         blockLaengeErmitteln()
         iAnzahlParts = getAnzahlBlocks()
     End Sub
@@ -42,7 +42,8 @@ Class FileSender
     Private Function getAnzahlBlocks(ByVal iBlockLaenge As Integer)
         Dim nStreamLaenge As Double = streamInput.Length
         Dim nBlockLaenge As Double = iBlockLaenge
-        Return nStreamLaenge / nBlockLaenge + 1D
+        ' One part a started block; an empty file still sends one empty part.
+        Return Math.Max(Math.Ceiling(nStreamLaenge / nBlockLaenge), 1D)
     End Function
     Public Function getAnzahlBlocks()
         Return getAnzahlBlocks(iBlockLaenge)

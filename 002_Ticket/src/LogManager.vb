@@ -59,8 +59,9 @@ Class LogManager
             Next
 
             Logs.Clear()
-            Threading.Monitor.Exit(Logs)
         Catch ex As Exception
+        Finally
+            Threading.Monitor.Exit(Logs)
         End Try
 
         Dim oSWri As StreamWriter = New StreamWriter(sComplLogPfad)
@@ -80,7 +81,9 @@ Class LogManager
     Public Shared Sub addLog(ByRef log As LogOberklasse)
         Try
             If checkIfLoggable(log) Then
-                Logs.Add(log)
+                SyncLock Logs
+                    Logs.Add(log)
+                End SyncLock
             End If
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -51,6 +51,7 @@ Public Class TicketPool
     Public Sub dispose()
         verbindungTrennen()
         con.AllesBeendenFuerShutdownCon()
+        tmrFileAbsenden.Dispose()
     End Sub
 
 #End Region
@@ -103,16 +104,18 @@ Public Class TicketPool
                 Next
             End If
 
-            '### DL
-            If fileReceivers.Count > 0 Then
-                For i As Integer = 0 To fileReceivers.Count - 1
-                    iSum += fileReceivers(i).getProzentFertig()
-                Next
-            End If
+            SyncLock fileReceivers
+                '### DL
+                If fileReceivers.Count > 0 Then
+                    For i As Integer = 0 To fileReceivers.Count - 1
+                        iSum += fileReceivers(i).getProzentFertig()
+                    Next
+                End If
 
-            If iSum <> 0 Then
-                iReturn = iSum / (fileSenders.Count + fileReceivers.Count)
-            End If
+                If iSum <> 0 Then
+                    iReturn = iSum / (fileSenders.Count + fileReceivers.Count)
+                End If
+            End SyncLock
 
 
         End SyncLock
@@ -209,34 +212,36 @@ Public Class TicketPool
 
         Dim i As Integer = 0
 
-        For i = 0 To fileReceivers.Count - 1
-            If fileReceivers(i).isID(sID) = True Then
-                bBekannterEmpfänger = True
-                Exit For
+        SyncLock fileReceivers
+            For i = 0 To fileReceivers.Count - 1
+                If fileReceivers(i).isID(sID) = True Then
+                    bBekannterEmpfänger = True
+                    Exit For
+                End If
+            Next
+
+            If bBekannterEmpfänger = False Then
+                Try
+                    fileReceivers.Add(New FileReceiver(MsgFromFile))
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+
+            Else
+                Select Case MsgFromFile
+                    Case "ENDEERREICHT"
+                        fileReceivers(i).close()
+
+                        fileReceivers.Remove(fileReceivers(i))
+                    Case "ABBRUCH"
+                        fileReceivers(i).abbruch()
+
+                        fileReceivers.Remove(fileReceivers(i))
+                    Case Else
+                        fileReceivers(i).addData(MsgFromFile)
+                End Select
             End If
-        Next
-
-        If bBekannterEmpfänger = False Then
-            Try
-                fileReceivers.Add(New FileReceiver(MsgFromFile))
-            Catch ex As Exception
-                MsgBox(ex.Message)
-            End Try
-
-        Else
-            Select Case MsgFromFile
-                Case "ENDEERREICHT"
-                    fileReceivers(i).close()
-
-                    fileReceivers.Remove(fileReceivers(i))
-                Case "ABBRUCH"
-                    fileReceivers(i).abbruch()
-
-                    fileReceivers.Remove(fileReceivers(i))
-                Case Else
-                    fileReceivers(i).addData(MsgFromFile)
-            End Select
-        End If
+        End SyncLock
 
     End Sub
 
@@ -264,11 +269,13 @@ Public Class TicketPool
 
         Dim sIDarray() As String = Split(sIDS, "=")
 
-        sIDlist.Clear()
+        SyncLock sIDlist
+            sIDlist.Clear()
 
-        For Each sID As String In sIDarray
-            sIDlist.Add(sID)
-        Next
+            For Each sID As String In sIDarray
+                sIDlist.Add(sID)
+            Next
+        End SyncLock
 
     End Sub
 
@@ -314,11 +321,13 @@ Public Class TicketPool
     Public Function getTransmissionRateInKBperSecound() As Integer
         Dim iReturn As Integer = 0
 
-        If fileReceivers.Count > 0 Then
-            For i As Integer = 0 To fileReceivers.Count - 1
-                iReturn += fileReceivers(i).getKBproSekunde()
-            Next
-        End If
+        SyncLock fileReceivers
+            If fileReceivers.Count > 0 Then
+                For i As Integer = 0 To fileReceivers.Count - 1
+                    iReturn += fileReceivers(i).getKBproSekunde()
+                Next
+            End If
+        End SyncLock
 
         Return iReturn
 

@@ -30,11 +30,10 @@ Class Tools
                 My.Computer.FileSystem.DeleteFile(sDateipfad)
             End If
 
-            Dim FStr As FileStream
             Try
-                FStr = New FileStream(sDateipfad, FileMode.Create)
-                FStr.Write(BDatei, 0, BDatei.Length)
-                FStr.Close()
+                Using FStr As New FileStream(sDateipfad, FileMode.Create)
+                    FStr.Write(BDatei, 0, BDatei.Length)
+                End Using
 
                 bSuccess = True
             Catch ex As Exception
@@ -70,9 +69,9 @@ Class Tools
         Dim sText As String = ""
         Try
             If My.Computer.FileSystem.FileExists(sPfad) Then
-                Dim oRead As New StreamReader(sPfad)
-                sText = oRead.ReadToEnd()
-                oRead.Close()
+                Using oRead As New StreamReader(sPfad)
+                    sText = oRead.ReadToEnd()
+                End Using
             End If
         Catch ex As Exception
             LogBuddy.WriteConsole(New AllgemeinLog("Error while reading file! Reason:", AllgemeinLog.Typen.Tools))
@@ -85,15 +84,17 @@ Class Tools
     Public Shared Function schreibeDatei(ByVal sPfad As String, ByVal sDaten As String) As String
         Dim sStatus As String = ""
         Try
+            ' The new content is written beside the file first, so a failed write keeps the old file.
+            Using srw As New StreamWriter(sPfad & ".neu")
+                srw.Write(sDaten)
+            End Using
             If My.Computer.FileSystem.FileExists(sPfad) Then
                 My.Computer.FileSystem.DeleteFile(sPfad)
             End If
-            Dim srw As New StreamWriter(sPfad)
-            srw.Write(sDaten)
-            srw.Close()
-
+            My.Computer.FileSystem.MoveFile(sPfad & ".neu", sPfad)
 
         Catch ex As Exception
+            sStatus = ex.Message
             LogBuddy.WriteConsole(New AllgemeinLog("Error while writing file! Reason:", AllgemeinLog.Typen.Tools))
             LogBuddy.WriteConsole(New AllgemeinLog(ex.Message, AllgemeinLog.Typen.Tools))
         End Try
@@ -149,12 +150,13 @@ Class Tools
         If My.Computer.FileSystem.FileExists(sMACDatei) Then
             sMode = Split(leseDatei(sMACDatei), vbNewLine)(0)
         Else
-            Dim oSWri As New StreamWriter(sMACDatei) With {.NewLine = vbNewLine}
-            oSWri.WriteLine("black")
-            oSWri.WriteLine("Replace with MAC ...")
-            oSWri.WriteLine("Replace with MAC ...")
-            oSWri.WriteLine("Replace with MAC ...")
-            oSWri.Close()
+            Using oSWri As New StreamWriter(sMACDatei) With {.NewLine = vbNewLine}
+                oSWri.WriteLine("black")
+                oSWri.WriteLine("Replace with MAC ...")
+                oSWri.WriteLine("Replace with MAC ...")
+                oSWri.WriteLine("Replace with MAC ...")
+            End Using
+            sMode = "black"
 
             LogBuddy.WriteConsole(New AllgemeinLog("Empty blacklist created!", AllgemeinLog.Typen.Tools))
         End If
@@ -193,9 +195,7 @@ Class Tools
 
             sPLST = sPLST & sMAC
 
-            schreibeDatei(sMACDatei, sPLST)
-
-            bSuccess = True
+            bSuccess = schreibeDatei(sMACDatei, sPLST) = ""
         ElseIf sCMode = "white" Then
             Dim temp() As String = Split(leseDatei(sMACDatei), vbNewLine)
 
@@ -209,9 +209,7 @@ Class Tools
                 Next
             End If
 
-            schreibeDatei(sMACDatei, currPlist)
-
-            bSuccess = True
+            bSuccess = schreibeDatei(sMACDatei, currPlist) = ""
         End If
         Return bSuccess
     End Function
@@ -231,9 +229,7 @@ Class Tools
 
             sPLST = sPLST & sMAC
 
-            schreibeDatei(sMACDatei, sPLST)
-
-            bSuccess = True
+            bSuccess = schreibeDatei(sMACDatei, sPLST) = ""
         ElseIf sCMode = "black" Then
             Dim temp() As String = Split(leseDatei(sMACDatei), vbNewLine)
 
@@ -247,9 +243,7 @@ Class Tools
                 Next
             End If
 
-            schreibeDatei(sMACDatei, currPlist)
-
-            bSuccess = True
+            bSuccess = schreibeDatei(sMACDatei, currPlist) = ""
         End If
         Return bSuccess
     End Function

@@ -25,21 +25,46 @@ Public Class RegelnTests
         Assert.Equal("", Verschluesselung.entschluesseln(sFest, "falsch"))
     End Sub
 
-    ' 5000 bytes: blocks of 6 and a shorter last one; 3000 bytes: exactly 750 blocks of 4; and an empty file.
+    ' 5000 bytes: blocks of 6 and a shorter last one; 100 bytes: exactly 100 blocks of 1; and an empty file.
+    ' The source is open in another reader, and the target holds an older file.
     <Theory>
     <InlineData(5000)>
-    <InlineData(3000)>
+    <InlineData(100)>
     <InlineData(0)>
     Public Sub Datei_wirdZerlegtUndZusammengesetzt(ByVal iLaenge As Integer)
         Dim sQuelle As String = TicketPoolTests.Zufallsdatei(iLaenge)
         Dim sZiel As String = sQuelle & ".ziel"
-        Dim sender As New FileSender(sQuelle, sZiel, "2")
-        Dim empfaenger As New FileReceiver(sender.getInfo())
-        Do Until sender.getLastOneSent()
-            empfaenger.addData(sender.getData())
-        Loop
-        sender.close()
-        empfaenger.close()
+        File.WriteAllText(sZiel, "alte Datei")
+        Using leser As FileStream = File.OpenRead(sQuelle)
+            Dim sender As New FileSender(sQuelle, sZiel, "2")
+            Dim empfaenger As New FileReceiver(sender.getInfo())
+            Do Until sender.getLastOneSent()
+                empfaenger.addData(sender.getData())
+            Loop
+            sender.close()
+            empfaenger.close()
+            Assert.Equal({100, 100}, {sender.getProzentFertig(), empfaenger.getProzentFertig()})
+        End Using
         Assert.Equal(File.ReadAllBytes(sQuelle), File.ReadAllBytes(sZiel))
+    End Sub
+
+    ' The first ban creates the list file, as a black list that holds the MAC.
+    <Fact>
+    Public Sub Bann_legtListeAnUndSperrt()
+        Dim sListe As String = Path.Combine(ServerProzess.NeuerOrdner(), ".mac.list")
+        Assert.True(Tools.ban(sListe, "02:FC:00:00:00:09"))
+        Assert.Contains("02:FC:00:00:00:09", Tools.getBlackList(sListe))
+    End Sub
+
+    ' A log whose text fails while the logs are saved leaves the lock free for the next save.
+    <Fact>
+    Public Sub Protokoll_FehlerBeimSpeichernGibtSperreFrei()
+        Dim sDatei As String = Path.GetTempFileName()
+        LogManager.setLogLevel(New List(Of LogManager.LogLevels) From {LogManager.LogLevels.All})
+        LogManager.addLog(New TicketLog(Nothing, "ohne Ticket", Today, Now))
+        LogManager.SaveLogs(sDatei)
+        Dim zweites As New Threading.Thread(Sub() LogManager.SaveLogs(sDatei)) With {.IsBackground = True}
+        zweites.Start()
+        Assert.True(zweites.Join(10000))
     End Sub
 End Class

@@ -48,6 +48,19 @@ Public Class TicketPoolTests
         Assert.Equal(TicketPool.AccessState.Waiting, ohneServer.getStatus())
     End Sub
 
+    ' A server that closes the connection at once ends the client's listening thread.
+    <Fact>
+    Public Sub Verbindung_vomServerGeschlossen_LauschenEndet()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim slot As New ClientSlot(CType(listener.LocalEndpoint, Net.IPEndPoint).Port, "127.0.0.1", "")
+        Assert.True(slot.connect())
+        listener.AcceptTcpClient().Close()
+        listener.Stop()
+        Dim lauschen As Thread = CType(GetType(ClientSlot).GetField("thrListen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(slot), Thread)
+        Assert.True(lauschen.Join(10000))
+    End Sub
+
     <Fact>
     Public Sub Tickets_erreichenNurIhreEmpfaenger()
         Using server As New ServerProzess(7103)

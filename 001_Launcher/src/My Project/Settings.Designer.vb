@@ -89,6 +89,23 @@ Namespace My
                 Return CType(Me("ServerIP"), String)
             End Get
         End Property
+
+        'The update server's account, set in the application's .config only.
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public ReadOnly Property UpdateUser() As String
+            Get
+                Return CType(Me("UpdateUser"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public ReadOnly Property UpdatePassword() As String
+            Get
+                Return CType(Me("UpdatePassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
