@@ -1,6 +1,5 @@
 Option Explicit On
 Option Infer Off
-Imports Ticket.CustomMsgBox.MsgBox
 
 Public Class Initial_Setup
 

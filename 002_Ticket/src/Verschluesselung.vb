@@ -54,7 +54,6 @@ Class Verschluesselung
         If Not sTextVerschluesselt = "" Then
             Try
                 Dim des As New RijndaelManaged()
-                Dim ergebnisAuslesen As Integer
                 Dim btAusgabe As Byte()
                 Dim intCount As Integer
                 Dim key As Byte()
