@@ -78,7 +78,7 @@ Class ClientSlot
     End Function
     Private Function getVerbindungsInformationen() As String
         Dim sErgebnis As String = ""
-        sErgebnis = sServerPassword & "<trenn>VerbindungsInfo</trenn>1.44<trenn>VerbindungsInfo</trenn>" & Tools.getMac()
+        sErgebnis = sServerPassword & Globales.sTrennVerbindungsInformationen & Globales.sVersion & Globales.sTrennVerbindungsInformationen & Tools.getMac()
         Return sErgebnis
     End Function
     Private Sub listen()

@@ -12,7 +12,7 @@ Class FileReceiver
     Public Sub New(ByVal sInfo As String)
         'sInfo contains the information about the file to save, 
         'data splitting etc. Devided by "/!.!\" 
-        Dim sInfoSplitted() As String = Split(sInfo, "/!.!\")
+        Dim sInfoSplitted() As String = Split(sInfo, Globales.sFileTransferInfoTrenn)
         sSchreibDatei = sInfoSplitted(0)
         sID = sInfoSplitted(1)
         iAnzahlParts = CInt(sInfoSplitted(2))

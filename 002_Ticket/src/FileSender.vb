@@ -68,7 +68,7 @@ Class FileSender
     Public Function getInfo() As String
         Dim sErgebnis As String = ""
         bInfoSchonVersendet = True
-        sErgebnis = sSpeicherDatei & "/!.!\" & sID & "/!.!\" & iAnzahlParts.ToString() & "/!.!\" & streamInput.Length.ToString()
+        sErgebnis = sSpeicherDatei & Globales.sFileTransferInfoTrenn & sID & Globales.sFileTransferInfoTrenn & iAnzahlParts.ToString() & Globales.sFileTransferInfoTrenn & streamInput.Length.ToString()
         Return sErgebnis
     End Function
     Public Function getData() As String

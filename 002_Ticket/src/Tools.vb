@@ -152,9 +152,9 @@ Class Tools
         Else
             Using oSWri As New StreamWriter(sMACDatei) With {.NewLine = vbNewLine}
                 oSWri.WriteLine("black")
-                oSWri.WriteLine("Replace with MAC ...")
-                oSWri.WriteLine("Replace with MAC ...")
-                oSWri.WriteLine("Replace with MAC ...")
+                oSWri.WriteLine(Globales.sReplaceWithMAC)
+                oSWri.WriteLine(Globales.sReplaceWithMAC)
+                oSWri.WriteLine(Globales.sReplaceWithMAC)
             End Using
             sMode = "black"
 
@@ -170,7 +170,7 @@ Class Tools
         Dim temp() As String = Split(leseDatei(sMACDatei), vbNewLine)
         If UBound(temp) > 0 Then
             For i = 1 To UBound(temp)
-                If Not temp(i) = "" And Not temp(i) = "Replace with MAC ..." Then
+                If Not temp(i) = "" And Not temp(i) = Globales.sReplaceWithMAC Then
                     cMACs += 1
                 End If
             Next
