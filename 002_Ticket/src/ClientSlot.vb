@@ -77,9 +77,7 @@ Class ClientSlot
         Return bErgebnis
     End Function
     Private Function getVerbindungsInformationen() As String
-        Dim sErgebnis As String = ""
-        sErgebnis = sServerPassword & Globales.sTrennVerbindungsInformationen & Globales.sVersion & Globales.sTrennVerbindungsInformationen & Tools.getMac()
-        Return sErgebnis
+        Return sServerPassword & Globales.sTrennVerbindungsInformationen & Globales.sVersion & Globales.sTrennVerbindungsInformationen & Tools.getMac()
     End Function
     Private Sub listen()
         Dim sNachricht As String

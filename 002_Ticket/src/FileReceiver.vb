@@ -25,9 +25,7 @@ Class FileReceiver
         If My.Computer.FileSystem.FileExists(sSchreibDatei) Then My.Computer.FileSystem.DeleteFile(sSchreibDatei)
     End Sub
     Public Function isID(ByVal sID As String) As Boolean
-        Dim bErgebnis As Boolean = False
-        If sID = Me.sID Then bErgebnis = True
-        Return bErgebnis
+        Return sID = Me.sID
     End Function
     Public Function getKBproSekunde() As Integer
         Return iKBbereitsEingetroffen / getVergangeneSekunden()

@@ -13,7 +13,6 @@ Class FileSender
 
     Public Sub New(ByVal sSourceFile As String, ByVal sDestinationFile As String, ByVal sReceiverID As String)
         sAusleseDatei = sSourceFile
-        iBlockLaenge = iBlockLaenge
         sSpeicherDatei = sDestinationFile
         sEmpfaengerID = sReceiverID
         sID = (sSourceFile.GetHashCode() & My.User.Name.GetHashCode() & My.Computer.Clock.LocalTime.ToString().GetHashCode()).GetHashCode()
@@ -27,7 +26,7 @@ Class FileSender
     Public Function getInfoSchonVersendet() As Boolean
         Return bInfoSchonVersendet
     End Function
-    Public Function getEmpfaengerID()
+    Public Function getEmpfaengerID() As String
         Return sEmpfaengerID
     End Function
     Public Function getID() As String
@@ -58,18 +57,14 @@ Class FileSender
         Return bBuf
     End Function
     Public Function getLastOneSent() As Boolean
-        Dim bErgebnis As Boolean = False
-        bErgebnis = bEndeErreicht
-        Return bErgebnis
+        Return bEndeErreicht
     End Function
     Public Shared Function ByteArrayToString(ByRef Barr As Byte()) As String
         Return System.Convert.ToBase64String(Barr)
     End Function
     Public Function getInfo() As String
-        Dim sErgebnis As String = ""
         bInfoSchonVersendet = True
-        sErgebnis = sSpeicherDatei & Globales.sFileTransferInfoTrenn & sID & Globales.sFileTransferInfoTrenn & iAnzahlParts.ToString() & Globales.sFileTransferInfoTrenn & streamInput.Length.ToString()
-        Return sErgebnis
+        Return sSpeicherDatei & Globales.sFileTransferInfoTrenn & sID & Globales.sFileTransferInfoTrenn & iAnzahlParts.ToString() & Globales.sFileTransferInfoTrenn & streamInput.Length.ToString()
     End Function
     Public Function getData() As String
         iAnzahlPartsAbgeholt += 1

@@ -96,18 +96,15 @@ Class LogManager
     End Sub
 
     Public Shared Function newTicketLog(ByRef pticket As Ticket, ByVal anmerkung As String, ByVal pdate As Date, ByVal ptime As Date) As TicketLog
-        Dim log As New TicketLog(pticket, anmerkung, pdate, ptime)
-        Return log
+        Return New TicketLog(pticket, anmerkung, pdate, ptime)
     End Function
 
     Public Shared Function newServerLog(ByVal servernachricht As String, ByVal anmerkung As String, ByVal pdate As Date, ByVal ptime As Date) As ServerLog
-        Dim log As New ServerLog(servernachricht, anmerkung, pdate, ptime)
-        Return log
+        Return New ServerLog(servernachricht, anmerkung, pdate, ptime)
     End Function
 
     Public Shared Function newClientLog(ByVal clientnachricht As String, ByVal status As Integer, ByVal anmerkung As String, ByVal pdate As Date, ByVal ptime As Date)
-        Dim log As New ClientLog(clientnachricht, status, anmerkung, pdate, ptime)
-        Return log
+        Return New ClientLog(clientnachricht, status, anmerkung, pdate, ptime)
     End Function
 
     Private Shared Function checkIfLoggable(ByVal Log As LogOberklasse) As Boolean

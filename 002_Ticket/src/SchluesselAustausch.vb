@@ -5,13 +5,9 @@ Friend Class SchluesselAustausch
 
     Public Shared Function begin(ByVal sNachricht As String) As String
         LogBuddy.WriteConsole(New AllgemeinLog("Starting key-exchange ...", AllgemeinLog.Typen.Schluesselaustausch))
-        Dim sReturn As String = ""
-
         keyGenerieren()
 
-        sReturn = "1;" & manipuliere(StringToInt(sNachricht), iKey)
-
-        Return sReturn
+        Return "1;" & manipuliere(StringToInt(sNachricht), iKey)
     End Function
 
     Private Shared Sub keyGenerieren()
@@ -45,7 +41,7 @@ Friend Class SchluesselAustausch
         Dim i As Integer
 
         For i = 0 To UBound(ints)
-            sReturn = sReturn & Chr(ints(i)).ToString()
+            sReturn = sReturn & Chr(ints(i))
         Next
 
         Return sReturn

@@ -26,13 +26,11 @@ Public Class Ticket
     Public Overrides Function ToString() As String
         Dim sReturn As String = ""
 
-        Dim sTr As String = sTrennZeichen
-
-        sReturn = sReturn & (Dos & sTr)
-        sReturn = sReturn & (Prg & sTr)
-        sReturn = sReturn & (Abs & sTr)
-        sReturn = sReturn & (Emf & sTr)
-        sReturn = sReturn & (Dte & sTr)
+        sReturn = sReturn & (Dos & sTrennZeichen)
+        sReturn = sReturn & (Prg & sTrennZeichen)
+        sReturn = sReturn & (Abs & sTrennZeichen)
+        sReturn = sReturn & (Emf & sTrennZeichen)
+        sReturn = sReturn & (Dte & sTrennZeichen)
         sReturn &= Dta
 
         Return sReturn
@@ -40,9 +38,7 @@ Public Class Ticket
 
     Public Sub fromString(ByVal sTicketString As String)
 
-        Dim sTr As String = sTrennZeichen
-
-        Dim Part() As String = Split(sTicketString, sTr)
+        Dim Part() As String = Split(sTicketString, sTrennZeichen)
 
         Dos = Part(0)
         Prg = Part(1)

@@ -65,17 +65,14 @@ Public Class TicketPool
     ''' <param name="sDestinationFile">Der Pfad wo die Datei gespeichert werden soll</param>
     ''' <param name="sReceiverID">Die ID des Empfänger</param>
     Public Function sendFile(ByVal sSourceFile As String, ByVal sDestinationFile As String, ByVal sReceiverID As String) As String
-        Dim sReturn As String = ""
-
         Dim newFileSender As New FileSender(sSourceFile, sDestinationFile, sReceiverID)
-        sReturn = newFileSender.getID()
 
         SyncLock fileSenders
             fileSenders.Add(newFileSender)
         End SyncLock
 
 
-        Return sReturn
+        Return newFileSender.getID()
     End Function
 
     Public Function getFileTransferProgressPercent(ByVal sID As String) As Integer
@@ -132,9 +129,9 @@ Public Class TicketPool
                     'Abbruch Ticket senden
 
                     Dim tiAbbruchTicket As New Ticket()
-                    tiAbbruchTicket.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                    tiAbbruchTicket.setReceiverID(fileSenders(i).getEmpfaengerID())
                     tiAbbruchTicket.setSenderID(sMyID)
-                    tiAbbruchTicket.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ABBRUCH")
+                    tiAbbruchTicket.setData(fileSenders(i).getID() & Globales.fleTrennzeichen & "ABBRUCH")
                     tiAbbruchTicket.setApplicationID("Filetransfer")
 
                     con.send("fle" & tiAbbruchTicket.ToString(), "ukn", False)
@@ -168,12 +165,12 @@ Public Class TicketPool
                     If fileSenders(i).bIgnorieren = False Then
                         If fileSenders(i).getLastOneSent() = False Then
                             Dim tiFleTransmission As New Ticket()
-                            tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                            tiFleTransmission.setReceiverID(fileSenders(i).getEmpfaengerID())
                             tiFleTransmission.setSenderID(sMyID)
                             If fileSenders(i).getInfoSchonVersendet() = True Then
-                                tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getData())
+                                tiFleTransmission.setData(fileSenders(i).getID() & Globales.fleTrennzeichen & fileSenders(i).getData())
                             Else
-                                tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & fileSenders(i).getInfo())
+                                tiFleTransmission.setData(fileSenders(i).getID() & Globales.fleTrennzeichen & fileSenders(i).getInfo())
                             End If
 
                             tiFleTransmission.setApplicationID("Filetransfer")
@@ -181,9 +178,9 @@ Public Class TicketPool
                             con.send("fle" & tiFleTransmission.ToString(), "ukn", False)
                         Else
                             Dim tiFleTransmission As New Ticket()
-                            tiFleTransmission.setReceiverID(CStr(fileSenders(i).getEmpfaengerID()))
+                            tiFleTransmission.setReceiverID(fileSenders(i).getEmpfaengerID())
                             tiFleTransmission.setSenderID(sMyID)
-                            tiFleTransmission.setData(CStr(fileSenders(i).getID()) & Globales.fleTrennzeichen & "ENDEERREICHT")
+                            tiFleTransmission.setData(fileSenders(i).getID() & Globales.fleTrennzeichen & "ENDEERREICHT")
                             tiFleTransmission.setApplicationID("Filetransfer")
 
                             con.send("fle" & tiFleTransmission.ToString(), "ukn", False)

@@ -56,8 +56,7 @@ Class Tools
 
     Public Shared Function getMac() As String
         Dim sMAC As String = ""
-        Dim i As New System.Management.ManagementClass("Win32_NetworkAdapterConfiguration")
-        For Each adapter As ManagementObject In i.GetInstances()
+        For Each adapter As ManagementObject In New ManagementClass("Win32_NetworkAdapterConfiguration").GetInstances()
             If CBool(adapter.Item("IPEnabled")) Then
                 sMAC = adapter.Item("MacAddress").ToString()
             End If
