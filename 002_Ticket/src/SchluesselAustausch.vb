@@ -52,9 +52,9 @@ Friend Class SchluesselAustausch
 
         Dim ints() As String
 
-        Dim sstInt() As String = Split(sInt, ";")
-        If UBound(sstInt) > 0 Then
-            sInt = sstInt(1)
+        Dim sTeile() As String = Split(sInt, ";")
+        If UBound(sTeile) > 0 Then
+            sInt = sTeile(1)
         End If
 
         ints = Split(sInt, sTrennzeichen)
@@ -73,9 +73,9 @@ Friend Class SchluesselAustausch
 
     Public Shared Function getStep(ByVal sNachricht As String) As Integer
         Dim Schritt As String = "0"
-        Dim sstInt() As String = Split(sNachricht, ";")
-        If UBound(sstInt) > 0 Then
-            Schritt = sstInt(0)
+        Dim sTeile() As String = Split(sNachricht, ";")
+        If UBound(sTeile) > 0 Then
+            Schritt = sTeile(0)
         End If
         Return CInt(Schritt)
     End Function
@@ -84,9 +84,9 @@ Friend Class SchluesselAustausch
 
         Dim sReturn As String = ""
 
-        Dim sstInt() As String = Split(sMsg, ";")
-        Dim Schritt As Integer = CInt(sstInt(0))
-        Dim sNachricht As String = sstInt(1)
+        Dim sTeile() As String = Split(sMsg, ";")
+        Dim Schritt As Integer = CInt(sTeile(0))
+        Dim sNachricht As String = sTeile(1)
 
         LogBuddy.WriteConsole(New AllgemeinLog("Key-exchange part " & Schritt.ToString & " ...", AllgemeinLog.Typen.Schluesselaustausch))
 

@@ -8,8 +8,8 @@ Class Verschluesselung
     Public Shared Function verschluesseln(ByVal sTextZumVerschluesseln As String, ByVal sPasswort As String) As String
         Dim sTextVerschluesselt As String = ""
         Try
-            Dim des As New RijndaelManaged()
-            Dim durcheinander As Byte()
+            Dim rijndael As New RijndaelManaged()
+            Dim klartext As Byte()
             Dim key As Byte()
             Dim IV As Byte()
 
@@ -17,21 +17,21 @@ Class Verschluesselung
             key = oMD5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(sPasswort))
             oMD5.Clear()
 
-            des.Key = key
-            des.GenerateIV()
-            IV = des.IV
+            rijndael.Key = key
+            rijndael.GenerateIV()
+            IV = rijndael.IV
 
             Dim ausgabeSpeicher As New MemoryStream()
 
             ausgabeSpeicher.Write(IV, 0, IV.Length)
 
 
-            Dim oCryptStream As New CryptoStream(ausgabeSpeicher, des.CreateEncryptor(), CryptoStreamMode.Write)
+            Dim oCryptStream As New CryptoStream(ausgabeSpeicher, rijndael.CreateEncryptor(), CryptoStreamMode.Write)
 
 
 
-            durcheinander = System.Text.Encoding.UTF8.GetBytes(sTextZumVerschluesseln)
-            oCryptStream.Write(durcheinander, 0, durcheinander.Length)
+            klartext = System.Text.Encoding.UTF8.GetBytes(sTextZumVerschluesseln)
+            oCryptStream.Write(klartext, 0, klartext.Length)
             oCryptStream.FlushFinalBlock()
 
             Dim sChifre As Byte() = ausgabeSpeicher.ToArray()
@@ -39,7 +39,7 @@ Class Verschluesselung
             sTextVerschluesselt = Convert.ToBase64String(sChifre)
 
             oCryptStream.Close()
-            des.Clear()
+            rijndael.Clear()
 
         Catch ex As Exception
             LogBuddy.WriteConsole(New AllgemeinLog("Encryption-Error ..." & ex.Message, AllgemeinLog.Typen.Verschluesselung))
@@ -53,35 +53,35 @@ Class Verschluesselung
 
         If Not sTextVerschluesselt = "" Then
             Try
-                Dim des As New RijndaelManaged()
+                Dim rijndael As New RijndaelManaged()
                 Dim btAusgabe As Byte()
                 Dim intCount As Integer
                 Dim key As Byte()
-                Dim spalte As Integer = 16
+                Dim ivLaenge As Integer = 16
                 Dim IV As Byte()
 
                 Dim oMD5 As New MD5CryptoServiceProvider()
                 key = oMD5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(sPasswort))
                 oMD5.Clear()
 
-                Dim btEndeEntschl As Byte() = Convert.FromBase64String(sTextVerschluesselt)
-                Dim eingabeSpeicher As New MemoryStream(btEndeEntschl)
+                Dim btVerschluesselt As Byte() = Convert.FromBase64String(sTextVerschluesselt)
+                Dim eingabeSpeicher As New MemoryStream(btVerschluesselt)
 
                 ReDim IV(0 To 15)
-                eingabeSpeicher.Read(IV, 0, spalte)
+                eingabeSpeicher.Read(IV, 0, ivLaenge)
 
-                des.IV = IV
-                des.Key = key
+                rijndael.IV = IV
+                rijndael.Key = key
 
-                Dim myCryptStream As New CryptoStream(eingabeSpeicher, des.CreateDecryptor(), CryptoStreamMode.Read)
-                ReDim btAusgabe(0 To CInt(eingabeSpeicher.Length - spalte))
+                Dim myCryptStream As New CryptoStream(eingabeSpeicher, rijndael.CreateDecryptor(), CryptoStreamMode.Read)
+                ReDim btAusgabe(0 To CInt(eingabeSpeicher.Length - ivLaenge))
 
                 intCount = myCryptStream.Read(btAusgabe, 0, btAusgabe.Length)
                 sEntschluesselt = System.Text.Encoding.UTF8.GetString(btAusgabe, 0, intCount)
 
 
                 myCryptStream.Close()
-                des.Clear()
+                rijndael.Clear()
 
             Catch ex As Exception
                 LogBuddy.WriteConsole(New AllgemeinLog("Decryption-Error ..." & ex.Message, AllgemeinLog.Typen.Verschluesselung))
