@@ -2,8 +2,8 @@ Imports Ticket
 Public Class ChatOnline
     Private WithEvents pool As New TicketPool(7000, "localhost", "", "ChatServer")
     Dim sUsername As String = ""
-    Dim sCompleteList As Boolean = False
-    Public p As New Process
+    Dim bCompleteList As Boolean = False
+    Public browser As New Process
 
     Private Sub ChatOnline_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         sUsername = Username.tbUsername.Text
@@ -28,8 +28,8 @@ Public Class ChatOnline
 
         ' The first list received always selects @all; later updates keep the previous recipient
         ' if it is still listed, else fall back to @all.
-        If Not sCompleteList Then
-            sCompleteList = True
+        If Not bCompleteList Then
+            bCompleteList = True
             cmbReceiver.Text = "@all"
         Else
             If lastItemStillExists Then
@@ -69,18 +69,18 @@ Public Class ChatOnline
 
     Private Sub bAudio_Click(sender As Object, e As EventArgs) Handles bAudio.Click
 
-        Static sound As Long
+        Static audioClicks As Long
 
-        sound = sound + 1
+        audioClicks = audioClicks + 1
 
         ' The static counter cycles on each click: 1 stops the music, 2 restarts it looping and
         ' resets to 0, so the first click always stops.
-        If sound = 1 Then
+        If audioClicks = 1 Then
             My.Computer.Audio.Stop()
-        ElseIf sound = 2 Then
+        ElseIf audioClicks = 2 Then
             My.Computer.Audio.Play(My.Resources.My_Son, AudioPlayMode.BackgroundLoop)
-            If sound = 2 Then
-                sound = 0
+            If audioClicks = 2 Then
+                audioClicks = 0
             End If
         End If
     End Sub
@@ -143,6 +143,6 @@ Public Class ChatOnline
     End Sub
 
     Private Sub rtbOutput_LinkClicked(sender As Object, e As LinkClickedEventArgs) Handles rtbOutput.LinkClicked
-        p = Process.Start("IExplore.exe", e.LinkText)
+        browser = Process.Start("IExplore.exe", e.LinkText)
     End Sub
 End Class

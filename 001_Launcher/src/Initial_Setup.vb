@@ -18,7 +18,7 @@ Public Class Initial_Setup
         My.Settings.Reload()
     End Sub
 
-    Private Sub tbFilePath_MouseEnter(sender As Object, e As EventArgs) Handles tbFilePath.GotFocus
+    Private Sub tbFilePath_GotFocus(sender As Object, e As EventArgs) Handles tbFilePath.GotFocus
         Dim MyTextBox As TextBox = DirectCast(sender, TextBox)
         ' Gray text marks the placeholder: entering the box clears it only then, so a real path
         ' the player typed or browsed to is kept.
@@ -29,7 +29,7 @@ Public Class Initial_Setup
         MyTextBox = Nothing
     End Sub
 
-    Private Sub tbFilePath_MouseLeave(sender As Object, e As EventArgs) Handles tbFilePath.LostFocus
+    Private Sub tbFilePath_LostFocus(sender As Object, e As EventArgs) Handles tbFilePath.LostFocus
         Dim MyTextBox As TextBox = DirectCast(sender, TextBox)
         If MyTextBox.Text = "" Then
             MyTextBox.ForeColor = Color.Gray

@@ -58,11 +58,11 @@ Partial Public Class main_page
         Me.bChat.Enabled() = False
         ' Connect blocks the Load until it connects or fails. pbYes and pbNo sit at the same
         ' location, and exactly one of them is shown.
-        Dim ipLocalEndPoint As New IPEndPoint(IPAddress.Parse(My.Settings.ServerIP), 3724)
+        Dim serverEndPoint As New IPEndPoint(IPAddress.Parse(My.Settings.ServerIP), 3724)
         Dim tcpClient As New TcpClient()
         Try
-            'Try to Connect to the ipLocalEndPoint.
-            tcpClient.Connect(ipLocalEndPoint)
+            'Try to Connect to the serverEndPoint.
+            tcpClient.Connect(serverEndPoint)
 
             pbYes.Show()
         Catch ex As Exception
@@ -157,19 +157,19 @@ Partial Public Class main_page
     End Sub
 
     ''' <summary>
-    ''' b counts bAudio clicks. Click 1 stops the music, and click 2 restarts it and resets b to 0.
+    ''' audioClicks counts bAudio clicks. Click 1 stops the music, and click 2 restarts it and resets audioClicks to 0.
     ''' </summary>
-    Dim b As Long
+    Dim audioClicks As Long
 
     Private Sub bAudio_Click(sender As Object, e As EventArgs) Handles bAudio.Click
-        b += 1
-        If b = 1 Then
+        audioClicks += 1
+        If audioClicks = 1 Then
             My.Computer.Audio.Stop()
-        ElseIf b = 2 Then
+        ElseIf audioClicks = 2 Then
             My.Computer.Audio.Play(My.Resources.My_Son,
                 AudioPlayMode.BackgroundLoop)
-            If b = 2 Then
-                b = 0
+            If audioClicks = 2 Then
+                audioClicks = 0
             End If
         End If
     End Sub

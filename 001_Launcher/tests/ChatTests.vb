@@ -66,9 +66,9 @@ Public Class ChatTests
                                    Assert.Equal("Geben Sie bitte Ihre Nachricht ein!", Oberflaeche.Meldung())
 
                                    Oberflaeche.Handler(chat, "rtbOutput_LinkClicked", chat.rtbOutput, New LinkClickedEventArgs("http://www.example.org/"))
-                                   chat.p.WaitForExit()
-                                   Assert.Equal(0, chat.p.ExitCode)
-                                   Assert.Equal("http://www.example.org/", chat.p.StartInfo.Arguments)
+                                   chat.browser.WaitForExit()
+                                   Assert.Equal(0, chat.browser.ExitCode)
+                                   Assert.Equal("http://www.example.org/", chat.browser.StartInfo.Arguments)
 
                                    ' The chosen receiver leaves: @all is chosen again.
                                    anderer.dispose()

@@ -89,9 +89,9 @@ Public Class HauptfensterTests
                                    Assert.False(f.Visible)
                                    Assert.Equal(Platzhalter, s.tbFilePath.Text)
                                    Assert.Equal(Color.Gray, s.tbFilePath.ForeColor)
-                                   Oberflaeche.Handler(s, "tbFilePath_MouseEnter", s.tbFilePath, EventArgs.Empty)
+                                   Oberflaeche.Handler(s, "tbFilePath_GotFocus", s.tbFilePath, EventArgs.Empty)
                                    Assert.Equal("", s.tbFilePath.Text)
-                                   Oberflaeche.Handler(s, "tbFilePath_MouseLeave", s.tbFilePath, EventArgs.Empty)
+                                   Oberflaeche.Handler(s, "tbFilePath_LostFocus", s.tbFilePath, EventArgs.Empty)
                                    Assert.Equal(Platzhalter, s.tbFilePath.Text)
                                    Assert.Equal(Color.Gray, s.tbFilePath.ForeColor)
                                    s.FolderBrowserDialog1.SelectedPath = sOrdner
