@@ -55,7 +55,7 @@ Partial Public Class main_page
 
     Public Sub Serverstatus()
         CheckForIllegalCrossThreadCalls = False
-        Me.bChat.Enabled() = False
+        Me.bChat.Enabled = False
         ' Connect blocks the Load until it connects or fails. pbYes and pbNo sit at the same
         ' location, and exactly one of them is shown.
         Dim serverEndPoint As New IPEndPoint(IPAddress.Parse(My.Settings.ServerIP), 3724)
@@ -94,9 +94,9 @@ Partial Public Class main_page
             My.Computer.Audio.Stop()
             ' Hiding the button keeps bAudio_Click's counter valid, because that counter assumes
             ' the music starts out playing.
-            Me.bAudio.Visible() = False
+            Me.bAudio.Visible = False
         Else
-            Me.bAudio.Enabled() = True
+            Me.bAudio.Enabled = True
             My.Computer.Audio.Play(My.Resources.My_Son,
                                            AudioPlayMode.BackgroundLoop)
         End If
