@@ -7,13 +7,13 @@ if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command
     $SUDO apt-get update
     DEBIAN_FRONTEND=noninteractive $SUDO apt-get install -y mono-complete xvfb xauth python3
 fi
-for p in stubs/System.Management/System.Management.vbproj 001_Launcher/src/Launcher.vbproj examples/TicketChat/TicketChat.vbproj; do
+for p in stubs/System.Management/System.Management.vbproj Launcher/src/Launcher.vbproj examples/TicketChat/TicketChat.vbproj; do
     dotnet build "$p"
 done
 . ./stubs/umgebung.sh
-dotnet test 002_Ticket/tests/Ticket.Tests.vbproj
+dotnet test Ticket/tests/Ticket.Tests.vbproj
 if [ -n "$DISPLAY" ]; then
-    dotnet test 001_Launcher/tests/Launcher.Tests.vbproj
+    dotnet test Launcher/tests/Launcher.Tests.vbproj
 else
-    xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test 001_Launcher/tests/Launcher.Tests.vbproj
+    xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test Launcher/tests/Launcher.Tests.vbproj
 fi
