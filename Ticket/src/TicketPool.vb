@@ -247,9 +247,9 @@ Public Class TicketPool
         Dim tiAngekommen As New Ticket()
         tiAngekommen.fromString(sTIK)
 
-        Dim sOwnPrgID As String = tiAngekommen.getApplicationID()
+        Dim sTicketPrgID As String = tiAngekommen.getApplicationID()
 
-        If sOwnPrgID = sMyPrg Then
+        If sTicketPrgID = sMyPrg Then
 
             SyncLock angekommeneTickets
                 angekommeneTickets.Add(tiAngekommen)
